@@ -1,0 +1,116 @@
+Imports System.Threading
+
+''' <summary>
+''' Drives the program as a user would: its form on an STA thread of its own, keys through SendKeys,
+''' and the dialogs it opens answered as they appear (message boxes are recorded in Messages).
+''' </summary>
+Module UI
+    Public Messages As New List(Of String)
+    ''' <summary>The answer to the next Yes/No message box.</summary>
+    Public YesNo As DialogResult = DialogResult.Yes
+    Private ReadOnly mDialogs As New Queue(Of Action(Of Form))
+    Private mblnBusy As Boolean
+
+    ''' <summary>Runs the body on a fresh STA thread and rethrows what it threw.</summary>
+    Sub Run(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Dim th As New Thread(Sub()
+                                 Dim tmr As New Windows.Forms.Timer With {.Interval = 50}
+                                 AddHandler tmr.Tick, AddressOf subTick
+                                 tmr.Start()
+                                 Try
+                                     body()
+                                 Catch ex As Exception
+                                     err = ex
+                                 End Try
+                                 tmr.Dispose()
+                             End Sub)
+        Messages.Clear()
+        mDialogs.Clear()
+        th.SetApartmentState(ApartmentState.STA)
+        th.Start()
+        th.Join()
+        If err IsNot Nothing Then Throw New Exception(err.ToString)
+    End Sub
+
+    ''' <summary>What to do with the next dialog (not a message box) that opens.</summary>
+    Sub OnDialog(ByVal act As Action(Of Form))
+        mDialogs.Enqueue(act)
+    End Sub
+
+    Private Sub subTick(ByVal sender As Object, ByVal e As EventArgs)
+        If mblnBusy Then Exit Sub
+        mblnBusy = True
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray
+            If Not frm.Visible OrElse TypeOf frm Is frmMT0901 Then Continue For
+            Dim typ As Type = frm.GetType
+            If typ.Name = "MessageBoxForm" Then
+                Dim flg = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                Messages.Add(CStr(typ.GetField("msgbox_text", flg).GetValue(frm)))
+                Dim blnYesNo As Boolean = CType(typ.GetField("msgbox_buttons", flg).GetValue(frm), MessageBoxButtons) = MessageBoxButtons.YesNo
+                frm.DialogResult = If(blnYesNo, YesNo, DialogResult.OK)
+            ElseIf mDialogs.Count > 0 Then
+                mDialogs.Dequeue()(frm)
+            End If
+            Exit For
+        Next
+        mblnBusy = False
+    End Sub
+
+    Sub Pump(Optional ByVal intMs As Integer = 200)
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        Do While sw.ElapsedMilliseconds < intMs
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>Starts the form on the test database, as the program starts it.</summary>
+    Function StartForm() As frmMT0901
+        gobjCommDB = New clsCommDB.mclsCommDB
+        gobjCommDB.mcnnMate.ConnectionString = gobjCommDB.Xml初期設定.Xml接続.Replace("Database=mt0901", "Database=mt0901_test")
+        Dim frm As New frmMT0901
+        frm.Show()
+        Pump(500)
+        Return frm
+    End Function
+
+    ''' <summary>The control that has the keyboard focus.</summary>
+    Function Focused() As Control
+        Dim ctrl As Control = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Visible)
+        Do While TypeOf ctrl Is ContainerControl AndAlso CType(ctrl, ContainerControl).ActiveControl IsNot Nothing
+            ctrl = CType(ctrl, ContainerControl).ActiveControl
+        Loop
+        Return ctrl
+    End Function
+
+    ''' <summary>Sends one key message to the focused control, through its pre-processing like a typed key.</summary>
+    Private Sub subSend(ByVal intMsg As Integer, ByVal intParam As Integer)
+        Dim ctrl As Control = Focused()
+        Dim msg As Message = Message.Create(ctrl.Handle, intMsg, New IntPtr(intParam), IntPtr.Zero)
+        If Not ctrl.PreProcessMessage(msg) Then
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctrl, {msg})
+        End If
+    End Sub
+
+    ''' <summary>Presses a key: its key-down, its character for Enter, its key-up.</summary>
+    Sub Key(ByVal k As Keys)
+        subSend(&H100, k)
+        If k = Windows.Forms.Keys.Return Then subSend(&H102, 13)
+        subSend(&H101, k)
+        Pump(50)
+    End Sub
+
+    ''' <summary>Types the text into the focused control, then presses the keys that follow.</summary>
+    Sub Type(ByVal strText As String, ParamArray keysAfter() As Keys)
+        For Each chr As Char In strText
+            subSend(&H100, AscW(Char.ToUpper(chr)))
+            subSend(&H102, AscW(chr))
+            subSend(&H101, AscW(Char.ToUpper(chr)))
+        Next
+        For Each k As Keys In keysAfter
+            Key(k)
+        Next
+        Pump()
+    End Sub
+End Module
