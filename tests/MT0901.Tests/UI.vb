@@ -1,8 +1,9 @@
 Imports System.Threading
 
 ''' <summary>
-''' Drives the program as a user would: its form on an STA thread of its own, keys through SendKeys,
-''' and the dialogs it opens answered as they appear (message boxes are recorded in Messages).
+''' Drives the program as a user would: its form on an STA thread of its own, keys sent through the
+''' focused control's message handling, and the dialogs it opens answered as they appear (message
+''' boxes are recorded in Messages).
 ''' </summary>
 Module UI
     Public Messages As New List(Of String)
@@ -27,6 +28,7 @@ Module UI
                              End Sub)
         Messages.Clear()
         mDialogs.Clear()
+        YesNo = DialogResult.Yes
         th.SetApartmentState(ApartmentState.STA)
         th.Start()
         th.Join()
@@ -41,19 +43,16 @@ Module UI
     Private Sub subTick(ByVal sender As Object, ByVal e As EventArgs)
         If mblnBusy Then Exit Sub
         mblnBusy = True
-        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray
-            If Not frm.Visible OrElse TypeOf frm Is frmMT0901 Then Continue For
-            Dim typ As Type = frm.GetType
-            If typ.Name = "MessageBoxForm" Then
-                Dim flg = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                Messages.Add(CStr(typ.GetField("msgbox_text", flg).GetValue(frm)))
-                Dim blnYesNo As Boolean = CType(typ.GetField("msgbox_buttons", flg).GetValue(frm), MessageBoxButtons) = MessageBoxButtons.YesNo
-                frm.DialogResult = If(blnYesNo, YesNo, DialogResult.OK)
-            ElseIf mDialogs.Count > 0 Then
-                mDialogs.Dequeue()(frm)
-            End If
-            Exit For
-        Next
+        Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso Not TypeOf f Is frmMT0901)
+        If frm Is Nothing Then
+        ElseIf frm.GetType.Name = "MessageBoxForm" Then
+            Dim flg = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Messages.Add(CStr(frm.GetType.GetField("msgbox_text", flg).GetValue(frm)))
+            Dim blnYesNo As Boolean = CType(frm.GetType.GetField("msgbox_buttons", flg).GetValue(frm), MessageBoxButtons) = MessageBoxButtons.YesNo
+            frm.DialogResult = If(blnYesNo, YesNo, DialogResult.OK)
+        ElseIf mDialogs.Count > 0 Then
+            mDialogs.Dequeue()(frm)
+        End If
         mblnBusy = False
     End Sub
 
@@ -65,15 +64,63 @@ Module UI
         Loop
     End Sub
 
-    ''' <summary>Starts the form on the test database, as the program starts it.</summary>
+    ''' <summary>Starts the form on the test database as the program starts it, from the shipped settings.</summary>
     Function StartForm() As frmMT0901
+        subRestore("clsCommDB/INI/共通設定.xml", "INI/共通設定.xml")
+        subRestore("src/INI/MT0901_入金伝票入力.xml", "INI/MT0901_入金伝票入力.xml")
+        Rows("DELETE FROM URTZM WHERE REGNO = 999 AND S_DATE >= 20261201; DELETE FROM URTZT WHERE PGMID = 'MT0901'")
         gobjCommDB = New clsCommDB.mclsCommDB
-        gobjCommDB.mcnnMate.ConnectionString = gobjCommDB.Xml初期設定.Xml接続.Replace("Database=mt0901", "Database=mt0901_test")
+        gobjCommDB.mcnnMate.ConnectionString = fncTestDB()
         Dim frm As New frmMT0901
         frm.Show()
         Pump(500)
+        frm.Activate()
         Return frm
     End Function
+
+    Private Function fncTestDB() As String
+        Return New clsCommDB.mclsCommDB().Xml初期設定.Xml接続.Replace("Database=mt0901", "Database=mt0901_test")
+    End Function
+
+    ''' <summary>Puts back a settings file that a test or the program changed, from the source tree.</summary>
+    Private Sub subRestore(ByVal strSource As String, ByVal strOutput As String)
+        Dim strDir As String = AppDomain.CurrentDomain.BaseDirectory
+        IO.File.Copy(IO.Path.Combine(strDir, "../../../../..", strSource), IO.Path.Combine(strDir, strOutput), True)
+    End Sub
+
+    ''' <summary>Runs SQL on the test database, apart from the program's connection.</summary>
+    Function Rows(ByVal strSQL As String, ByVal ParamArray prm() As Object) As DataTable
+        Using cnn As New Npgsql.NpgsqlConnection(fncTestDB())
+            cnn.Open()
+            Return fncSelect(cnn, strSQL, prm)
+        End Using
+    End Function
+
+    ''' <summary>Types the keys of a slip (store, customer, date, number), each with Enter.</summary>
+    Sub OpenSlip(ByVal frm As frmMT0901, ByVal strTenpo As String, ByVal strKokyaku As String, ByVal strDate As String, ByVal strDenp As String)
+        frm.txtTenpo.Focus()
+        Type(strTenpo, Windows.Forms.Keys.Return)
+        Type(strKokyaku, Windows.Forms.Keys.Return)
+        Key(Windows.Forms.Keys.Return)
+        Type(strDate, Windows.Forms.Keys.Return)
+        Type(strDenp, Windows.Forms.Keys.Return)
+    End Sub
+
+    ''' <summary>Types a slip line: account, amount and memo, each with Enter, then Enter past the tick.</summary>
+    Sub TypeLine(ByVal strKamoku As String, ByVal strKin As String, ByVal strBiko As String)
+        Type(strKamoku, Windows.Forms.Keys.Return)
+        Type(strKin, Windows.Forms.Keys.Return)
+        Type(strBiko, Windows.Forms.Keys.Return, Windows.Forms.Keys.Return)
+    End Sub
+
+    ''' <summary>Clicks a cell of the grid: it takes the focus, and a button cell is pressed.</summary>
+    Sub ClickCell(ByVal grid As GrapeCity.Win.ElTabelle.MultiRowSheet, ByVal intRow As Integer, ByVal strKey As String)
+        Dim objCell As Object = grid.Item(intRow, strKey)
+        Dim ctrl = CType(objCell.GetType.GetField("Ctrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objCell), Control)
+        ctrl.Focus()
+        If TypeOf ctrl Is Button Then CType(ctrl, Button).PerformClick()
+        Pump()
+    End Sub
 
     ''' <summary>The control that has the keyboard focus.</summary>
     Function Focused() As Control
@@ -98,7 +145,7 @@ Module UI
         subSend(&H100, k)
         If k = Windows.Forms.Keys.Return Then subSend(&H102, 13)
         subSend(&H101, k)
-        Pump(50)
+        Pump(100)
     End Sub
 
     ''' <summary>Types the text into the focused control, then presses the keys that follow.</summary>
