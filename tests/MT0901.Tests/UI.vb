@@ -65,9 +65,11 @@ Module UI
     End Sub
 
     ''' <summary>Starts the form on the test database as the program starts it, from the shipped settings.</summary>
-    Function StartForm() As frmMT0901
-        subRestore("clsCommDB/INI/共通設定.xml", "INI/共通設定.xml")
-        subRestore("src/INI/MT0901_入金伝票入力.xml", "INI/MT0901_入金伝票入力.xml")
+    Function StartForm(Optional ByVal blnShipped As Boolean = True) As frmMT0901
+        If blnShipped Then
+            subRestore("clsCommDB/INI/共通設定.xml", "INI/共通設定.xml")
+            subRestore("src/INI/MT0901_入金伝票入力.xml", "INI/MT0901_入金伝票入力.xml")
+        End If
         Rows("DELETE FROM URTZM WHERE REGNO = 999 AND S_DATE >= 20261201; DELETE FROM URTZT WHERE PGMID = 'MT0901'")
         gobjCommDB = New clsCommDB.mclsCommDB
         gobjCommDB.mcnnMate.ConnectionString = fncTestDB()
@@ -124,7 +126,7 @@ Module UI
 
     ''' <summary>The control that has the keyboard focus.</summary>
     Function Focused() As Control
-        Dim ctrl As Control = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Visible)
+        Dim ctrl As Control = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
         Do While TypeOf ctrl Is ContainerControl AndAlso CType(ctrl, ContainerControl).ActiveControl IsNot Nothing
             ctrl = CType(ctrl, ContainerControl).ActiveControl
         Loop
@@ -134,6 +136,7 @@ Module UI
     ''' <summary>Sends one key message to the focused control, through its pre-processing like a typed key.</summary>
     Private Sub subSend(ByVal intMsg As Integer, ByVal intParam As Integer)
         Dim ctrl As Control = Focused()
+        If ctrl Is Nothing Then Exit Sub
         Dim msg As Message = Message.Create(ctrl.Handle, intMsg, New IntPtr(intParam), IntPtr.Zero)
         If Not ctrl.PreProcessMessage(msg) Then
             GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctrl, {msg})
@@ -146,6 +149,14 @@ Module UI
         If k = Windows.Forms.Keys.Return Then subSend(&H102, 13)
         subSend(&H101, k)
         Pump(100)
+    End Sub
+
+    ''' <summary>Presses a key while Shift is held down.</summary>
+    Sub ShiftKey(ByVal k As Keys)
+        subSend(&H100, Windows.Forms.Keys.ShiftKey)
+        Key(k)
+        subSend(&H101, Windows.Forms.Keys.ShiftKey)
+        Pump()
     End Sub
 
     ''' <summary>Types the text into the focused control, then presses the keys that follow.</summary>
