@@ -32,7 +32,8 @@ setup() {
 case "${1:-}" in
   test)
     setup mt0901 mt0901_test
-    dotnet test tests/MT0901.Tests/MT0901.Tests.vbproj ;;
+    dotnet test tests/MT0901.Tests/MT0901.Tests.vbproj | tee /tmp/mt0901-test.log
+    sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\).*/\2 passed, \1 failed/p' /tmp/mt0901-test.log ;;
   start)
     setup mt0901
     dotnet build src/MT0901.vbproj
