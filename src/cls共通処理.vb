@@ -21,7 +21,7 @@ Namespace Global.cls共通処理
 
         ''' <summary>The number in a field's text, "/" and "," left out; 0 for empty or other text.</summary>
         Public Function fncCheck_CLng(ByVal str As String) As Long
-            str = Replace(Replace(str & "", "/", ""), ",", "")
+            str = (str & "").Replace("/", "").Replace(",", "")
             If str.Trim = "" OrElse Not IsNumeric(str) Then Return 0
             Return CLng(str)
         End Function

@@ -52,7 +52,7 @@ Namespace Global.cntFkeyPanel
             For intI As Integer = 1 To 12
                 Dim intF As Integer = intI + mintShift
                 mbtn(intI).Text = mcntFPstrL_NAME(intF) & vbCrLf & mcntFPstrB_NAME(intF)
-                mbtn(intI).BackColor = mcntFPcolBColor(intF)
+                mbtn(intI).BackColor = If(mcntFPintF_FUNC(intF), mcntFPcolBColor(intF), SystemColors.Control)
                 mbtn(intI).ForeColor = mcntFPcolFColor(intF)
                 mbtn(intI).Enabled = mcntFPintF_FUNC(intF)
             Next

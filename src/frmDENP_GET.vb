@@ -24,12 +24,11 @@ Namespace Global.frmDENP_GET
 
         Public Sub New()
             MyBase.New("伝票検索")
-            AddHandler mdgv.DataBindingComplete, Sub(sender, e) If mdgv.Columns.Contains("KYAKU") Then mdgv.Columns("KYAKU").Visible = False
         End Sub
 
         Public Shadows Function ShowDialog() As DialogResult
             gblnOutFlag = False
-            mdgv.DataSource = fncSelect(mcnnMate,
+            Dim dtb As DataTable = fncSelect(mcnnMate,
                 "SELECT h.S_DATE AS 日付, h.TENPO AS 店舗, h.DENP AS 伝票番号, h.CCD AS 得意先, k.NM AS 得意先名," &
                 " COALESCE(SUM(m.DATA1), 0) AS 入金合計, h.KYAKU" &
                 " FROM URTZT h LEFT JOIN URTZM m USING (KAISYA, S_DATE, TENPO, REGNO, KUBN, DENP)" &
@@ -37,6 +36,8 @@ Namespace Global.frmDENP_GET
                 " WHERE h.KAISYA = @p0 AND h.KUBN = @p1 AND (@p2 = 0 OR h.TENPO = @p2) AND (@p3 = 0 OR h.CCD = @p3)" &
                 " GROUP BY h.S_DATE, h.TENPO, h.DENP, h.CCD, k.NM, h.KYAKU ORDER BY h.S_DATE DESC, h.TENPO, h.DENP",
                 gintInIKaisya, If(gintInDenpNo = 40, 30, -1), gintIn店舗, glngIn顧客)
+            dtb.Columns("KYAKU").ColumnMapping = MappingType.Hidden
+            mdgv.DataSource = dtb
             ActiveControl = mdgv
             Return MyBase.ShowDialog()
         End Function
