@@ -58,11 +58,11 @@ Namespace Global.Frm買掛売掛明細
                 prm.Add(gPara基本(1).lngFrom)
                 strWhere &= " AND h.S_DATE < @p1"
             End If
-            For Each objCol As KeyValuePair(Of Integer, String) In {New KeyValuePair(Of Integer, String)(2, "h.TENPO"), New KeyValuePair(Of Integer, String)(4, "h.CCD")}
-                If gPara基本(objCol.Key).blnWhereFlag Then
-                    prm.Add(gPara基本(objCol.Key).lngFrom)
-                    prm.Add(gPara基本(objCol.Key).lngTo)
-                    strWhere &= " AND " & objCol.Value & " BETWEEN @p" & (prm.Count - 2) & " AND @p" & (prm.Count - 1)
+            For Each intI As Integer In {2, 4}
+                If gPara基本(intI).blnWhereFlag Then
+                    prm.Add(gPara基本(intI).lngFrom)
+                    prm.Add(gPara基本(intI).lngTo)
+                    strWhere &= " AND h." & If(intI = 2, "TENPO", "CCD") & " BETWEEN @p" & (prm.Count - 2) & " AND @p" & (prm.Count - 1)
                 End If
             Next
             gudtOutTable_1 = fncSelect(mcnn,

@@ -33,6 +33,11 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Sub FieldNumbersLeaveOutSlashesAndCommasAndReadEmptyAsZero()
+        Assert.Equal({20261216L, 1234L, 0L, 0L}, {"2026/12/16", "1,234", "", "abc"}.Select(AddressOf fncCheck_CLng))
+    End Sub
+
+    <Fact>
     Sub ShiftedRowAndUnusableKeys()
         Dim pnl As New cntFkeyPanel.cntFkeyPanel
         Dim lstDown As New List(Of Integer)

@@ -1,5 +1,3 @@
-Imports System.Threading
-
 ''' <summary>
 ''' Drives the program as a user would: its form on an STA thread of its own, keys sent through the
 ''' focused control's message handling, and the dialogs it opens answered as they appear (message
