@@ -1,15 +1,7 @@
 ''' <summary>Issue 6 (and the exit of issue 2): the clerk change, F1 writing it back, and the settings screen.</summary>
 Public Class ClerkSettingsTests
     Private Sub subPickClerk(ByVal strCD As String, ByVal strPass As String)
-        UI.OnDialog(Sub(f)
-                        Dim dgv = f.Controls.OfType(Of DataGridView).First
-                        If strCD Is Nothing Then
-                            UI.Key(Keys.Escape)
-                            Exit Sub
-                        End If
-                        dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("CD").Value.ToString = strCD).Cells(0)
-                        UI.Key(Keys.Return)
-                    End Sub)
+        UI.PickInSearch(strCD)
         If strPass IsNot Nothing Then UI.OnDialog(Sub(f) UI.Type(strPass, Keys.Return))
     End Sub
 

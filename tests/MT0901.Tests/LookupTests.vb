@@ -1,25 +1,11 @@
 ''' <summary>Issue 5: the lookups on the key fields.</summary>
 Public Class LookupTests
-    ''' <summary>Picks the row with the code in the master search, or presses Esc for Nothing.</summary>
-    Private Sub subPick(ByVal strCD As String, Optional ByVal actBefore As Action(Of Form) = Nothing)
-        UI.OnDialog(Sub(f)
-                        If actBefore IsNot Nothing Then actBefore(f)
-                        Dim dgv = f.Controls.OfType(Of DataGridView).First
-                        If strCD Is Nothing Then
-                            UI.Key(Keys.Escape)
-                        Else
-                            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("CD").Value.ToString = strCD).Cells(0)
-                            UI.Key(Keys.Return)
-                        End If
-                    End Sub)
-    End Sub
-
     <Fact>
     Sub MasterSearchFillsStoreCustomerAndClerkAndEscLeavesTheField()
         UI.Run(Sub()
                    Dim frm = UI.StartForm()
                    Dim intRows As New List(Of Integer)
-                   subPick("2", Sub(f)
+                   UI.PickInSearch("2", Sub(f)
                                     Dim dgv = f.Controls.OfType(Of DataGridView).First
                                     intRows.Add(dgv.Rows.Count)
                                     Dim txtTo = f.Controls.OfType(Of Panel).First.Controls.OfType(Of TextBox).Last
@@ -32,20 +18,20 @@ Public Class LookupTests
                    Assert.Equal("2", frm.txtTenpo.Text)
                    Assert.Equal("駅前店", frm.lblTenpoNM.Text)
 
-                   subPick("1002")
+                   UI.PickInSearch("1002")
                    frm.txt顧客.Focus()
                    UI.Key(Keys.Home)
                    Assert.Equal("1002", frm.txt顧客.Text)
                    Assert.Equal("大阪物産", frm.lbl顧客NM.Text)
                    Assert.Equal("5002", frm.lblKmfCD.Text)
 
-                   subPick("3")
+                   UI.PickInSearch("3")
                    frm.txtTanto.Focus()
                    UI.Key(Keys.Home)
                    Assert.Equal("3", frm.txtTanto.Text)
                    Assert.Equal("鈴木 一郎", frm.lblTantoNM.Text)
 
-                   subPick(Nothing)
+                   UI.PickInSearch(Nothing)
                    frm.txtTenpo.Focus()
                    UI.Key(Keys.Home)
                    Assert.Equal("2", frm.txtTenpo.Text)

@@ -113,6 +113,20 @@ Module UI
         Type(strBiko, Windows.Forms.Keys.Return, Windows.Forms.Keys.Return)
     End Sub
 
+    ''' <summary>Picks the row with the code in the master search, or presses Esc for Nothing.</summary>
+    Sub PickInSearch(ByVal strCD As String, Optional ByVal actBefore As Action(Of Form) = Nothing)
+        UI.OnDialog(Sub(f)
+                        If actBefore IsNot Nothing Then actBefore(f)
+                        Dim dgv = f.Controls.OfType(Of DataGridView).First
+                        If strCD Is Nothing Then
+                            UI.Key(Keys.Escape)
+                        Else
+                            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("CD").Value.ToString = strCD).Cells(0)
+                            UI.Key(Keys.Return)
+                        End If
+                    End Sub)
+    End Sub
+
     ''' <summary>Clicks a cell of the grid: it takes the focus, and a button cell is pressed.</summary>
     Sub ClickCell(ByVal grid As GrapeCity.Win.ElTabelle.MultiRowSheet, ByVal intRow As Integer, ByVal strKey As String)
         Dim objCell As Object = grid.Item(intRow, strKey)
