@@ -10,7 +10,7 @@ Public Class StartupTests
                    Assert.Equal({"1 山田 太郎", "2 佐藤 花子", "3 鈴木 一郎"}, frm.cboTanto.Items.Cast(Of String))
                    Assert.StartsWith("1:現金      2:小切手    ", frm.lblKAMOKU_NM1.Text)
                    Assert.EndsWith("10:カード   ", frm.lblKAMOKU_NM2.Text)
-                   Assert.Equal({"1", "山田 太郎", "2026/12/16"}.Take(2).Concat({Format(Today, "yyyy/MM/dd")}), {frm.txtTanto.Text, frm.lblTantoNM.Text, frm.txtSDate.Text})
+                   Assert.Equal({"1", "山田 太郎", Format(Today, "yyyy/MM/dd")}, {frm.txtTanto.Text, frm.lblTantoNM.Text, frm.txtSDate.Text})
                    Assert.Equal({1, 3, 6, 7, 8, 13, 17}, Enumerable.Range(1, 24).Where(Function(i) frm.CntFP.mcntFPintF_FUNC(i)))
                    Assert.Same(frm.txtTenpo, UI.Focused)
                    frm.Close()
