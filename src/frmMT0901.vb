@@ -1313,14 +1313,14 @@ Public Class frmMT0901
 
     Private Sub cboTenpo_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
  cboTenpo.DropDown
-        ' Widened by the name label while the list is open. The close handler subtracts the same
-        ' amount.
+        ' Widened by the name label while the list is open. The close handler sets it back to end
+        ' where the label starts (Mono raises the close twice on a pick).
         cboTenpo.Width += lblTenpoNM.Width
     End Sub
 
     Private Sub cboTenpo_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
      cboTenpo.DropDownClosed
-        cboTenpo.Width = cboTenpo.Width - lblTenpoNM.Width
+        cboTenpo.Width = lblTenpoNM.Left - cboTenpo.Left
         txt顧客.Focus()
     End Sub
 
@@ -1331,7 +1331,6 @@ Public Class frmMT0901
         ' same order as the table rows.
         txtTenpo.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex)("CD").ToString
         lblTenpoNM.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex)("NM").ToString
-        cboTenpo.Width = cboTenpo.Width - lblTenpoNM.Width
         txt顧客.Focus()
     End Sub
 
@@ -1342,7 +1341,7 @@ Public Class frmMT0901
 
     Private Sub cboTanto_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
      cboTanto.DropDownClosed
-        cboTanto.Width = cboTanto.Width - lblTantoNM.Width
+        cboTanto.Width = lblTantoNM.Left - cboTanto.Left
         txtSDate.Focus()
     End Sub
 
@@ -1353,7 +1352,6 @@ Public Class frmMT0901
         ' same order as the table rows.
         txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("CD").ToString
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("NM").ToString
-        cboTanto.Width = cboTanto.Width - lblTantoNM.Width
         txtSDate.Focus()
     End Sub
 

@@ -177,6 +177,15 @@ Public Class MultiRowSheet
         Controls.Add(mpnlHead)
     End Sub
 
+    ''' <summary>
+    ''' The headers stay in the template's pixels, as the cells added later do, when the form scales.
+    ''' </summary>
+    Protected Overrides ReadOnly Property ScaleChildren As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
     Public Sub BeginInit() Implements ISupportInitialize.BeginInit
     End Sub
 
@@ -370,7 +379,9 @@ Public Class MultiRowSheet
         mintCol = intPos(1)
         mpnlBody.ScrollControlIntoView(CType(sender, Control))
         If HighlightEditText AndAlso TypeOf sender Is TextBox Then CType(sender, TextBox).SelectAll()
-        RaiseEvent EnterEdit(Me, New MEnterEditEventArgs)
+        ' Removing the focused row moves the focus on to another cell; only a cell the user enters
+        ' raises EnterEdit.
+        If Not mblnBusy Then RaiseEvent EnterEdit(Me, New MEnterEditEventArgs)
     End Sub
 
     Private Sub subCell_Validating(ByVal sender As Object, ByVal e As CancelEventArgs)

@@ -40,14 +40,22 @@ Public Class LookupTests
                End Sub)
     End Sub
 
-    ''' <summary>Opens the combo, picks row intI as a mouse click on it does, and closes it.</summary>
+    ''' <summary>
+    ''' Opens the combo and clicks row intI of its list as the mouse does (the release picks it and
+    ''' closes the list); the width is then what it was before, read before Mono's window system
+    ''' puts its own back.
+    ''' </summary>
     Private Sub subPickCombo(ByVal cbo As ComboBox, ByVal intI As Integer)
+        Dim intWidth As Integer = cbo.Width
         cbo.Focus()
         cbo.DroppedDown = True
         UI.Pump()
-        cbo.SelectedIndex = intI
-        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cbo, {EventArgs.Empty})
-        cbo.DroppedDown = False
+        Dim lst = CType(GetType(ComboBox).GetField("listbox_ctrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cbo), Control)
+        Dim intXY As Integer = (cbo.ItemHeight * intI + cbo.ItemHeight \ 2) << 16 Or 5
+        For Each intMsg As Integer In {&H201, &H202}
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lst, {Message.Create(lst.Handle, intMsg, New IntPtr(1), New IntPtr(intXY))})
+        Next
+        Assert.Equal(intWidth, cbo.Width)
         UI.Pump()
     End Sub
 

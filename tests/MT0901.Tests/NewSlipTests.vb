@@ -17,6 +17,7 @@ Public Class NewSlipTests
                    UI.Key(Keys.F12)
                    Assert.Equal({"　新規登録処理　を実行してもいよろしいですか？　"}, UI.Messages)
                    Assert.Equal("", frm.txtDenp.Text)
+                   Assert.Equal("伝票番号 :   " & strDenp & " を新規登録しました。", frm.CntFP.mcntFPstrMsg)
                    Dim dtb = UI.Rows("SELECT DKUBN, DATA1, MEMO1 FROM URTZM WHERE S_DATE = 20261201 AND TENPO = 1 AND REGNO = 999 AND KUBN = 30 AND DENP = @p0 ORDER BY GYO", CInt(strDenp))
                    Assert.Equal({"1 3000 現金入金", "2 500 小切手"}, dtb.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1) & " " & r(2)))
                    Assert.Equal(1L, UI.Rows("SELECT COUNT(*) FROM URTZT WHERE S_DATE = 20261201 AND KUBN = 30 AND CCD = 1001 AND KYAKU = 5001 AND DENP = @p0 AND TANTO = 1", CInt(strDenp)).Rows(0)(0))
