@@ -372,6 +372,7 @@ Public Class frmMT0901
                     subFkey_Function()
                     Call subSetFocus_KeyControl()
                 End If
+                If w_FrmPassWard IsNot Nothing Then w_FrmPassWard.Dispose()
 
             Case 8      '削除
                 Dim w_FrmPassWard As FrmPassWard.frmPassW = Nothing
@@ -387,6 +388,7 @@ Public Class frmMT0901
                     subFkey_Function()
                     Call subSetFocus_KeyControl()
                 End If
+                If w_FrmPassWard IsNot Nothing Then w_FrmPassWard.Dispose()
 
             Case 11     '検索
                 If genmMode = 処理Mode.変更 Or genmMode = 処理Mode.削除 Then
@@ -435,6 +437,7 @@ Public Class frmMT0901
                     ' initial values.
                     sub画面初期化(True)
                 End If
+                w_frmMT0901_設定.Dispose()
                 w_frmMT0901_設定 = Nothing
                 CntFP.cntsubFP_Disp(1)
                 Call subSetFocus_KeyControl()
