@@ -239,24 +239,24 @@ Public Class frmMT0901
                 End If
             End With
 
-            mblnFkeyUse(1) = True
-            mblnFkeyUse(3) = True
-            mblnFkeyUse(5) = False                              'ユーティリティモードへ移行
-            mblnFkeyUse(6) = True
-            mblnFkeyUse(7) = True
-            mblnFkeyUse(8) = True
-            mblnFkeyUse(9) = False
+            mblnFkeyUse(F終了) = True
+            mblnFkeyUse(F中止) = True
+            mblnFkeyUse(Fフリー) = False                              'ユーティリティモードへ移行
+            mblnFkeyUse(F新規) = True
+            mblnFkeyUse(F変更) = True
+            mblnFkeyUse(F削除) = True
+            mblnFkeyUse(F印刷) = False
             ' Search (F11) is offered only when changing or deleting, where an existing slip is
             ' picked.
             If genmMode = 処理Mode.新規 Then
-                mblnFkeyUse(11) = False
+                mblnFkeyUse(F検索) = False
             Else
-                mblnFkeyUse(11) = True
+                mblnFkeyUse(F検索) = True
             End If
-            mblnFkeyUse(12) = False
+            mblnFkeyUse(F実行) = False
             mblnFkeyUse(F担当) = True
             ' The settings screen is not offered in ASP mode.
-            mblnFkeyUse(17) = Not mblnModeASP           'ＡＳＰ専用
+            mblnFkeyUse(F設定) = Not mblnModeASP           'ＡＳＰ専用
             Call subFkey_Function()
 
             If 0 < mrsMEISAI.MaxMRows Then
@@ -330,7 +330,7 @@ Public Class frmMT0901
             ' While the mouse is over F1, F3 or the clerk key, exit checks and Validated handling
             ' are switched off. Those keys can then be clicked even when the current field holds
             ' invalid input.
-            If intI = 1 Or intI = 3 Or intI = F担当 Then
+            If intI = F終了 Or intI = F中止 Or intI = F担当 Then
                 NnsTextBox.NnsTextBox.NnsExitCheckSh = False
                 mblnChk_Cancel = True
             End If
@@ -342,23 +342,23 @@ Public Class frmMT0901
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
         Dim w_frmMT0901_設定 As frmMT0901_設定
         Select Case e
-            Case 1      '終了
+            Case F終了
                 Me.Close()
 
-            Case 3      '中止
+            Case F中止
                 Call sub画面初期化(False)
                 CntFP.mcntFPstrMsg = ""
                 CntFP.cntsubFP_Disp(5)
                 Call subSetFocus_KeyControl()
 
-            Case 6      '新規
+            Case F新規
                 genmMode = 処理Mode.新規
                 Call sub処理区分画面設定(genmMode)
                 txtDenp.Text = ""
-                mblnFkeyUse(11) = False
+                mblnFkeyUse(F検索) = False
                 subFkey_Function()
 
-            Case 7      '変更
+            Case F変更
                 Dim w_FrmPassWard As FrmPassWard.frmPassW = Nothing
                 If 0 < gintIni伝票変更Pass Then 'ＡＳＰ専用
                     w_FrmPassWard = New FrmPassWard.frmPassW
@@ -368,13 +368,13 @@ Public Class frmMT0901
                 If 0 = gintIni伝票変更Pass OrElse w_FrmPassWard.DialogResult = Windows.Forms.DialogResult.Yes Then                    'ＡＳＰ専用
                     genmMode = 処理Mode.変更
                     Call sub処理区分画面設定(genmMode)
-                    mblnFkeyUse(11) = True
+                    mblnFkeyUse(F検索) = True
                     subFkey_Function()
                     Call subSetFocus_KeyControl()
                 End If
                 If w_FrmPassWard IsNot Nothing Then w_FrmPassWard.Dispose()
 
-            Case 8      '削除
+            Case F削除
                 Dim w_FrmPassWard As FrmPassWard.frmPassW = Nothing
                 If 0 < gintIni伝票削除Pass Then 'ＡＳＰ専用
                     w_FrmPassWard = New FrmPassWard.frmPassW
@@ -384,13 +384,13 @@ Public Class frmMT0901
                 If 0 = gintIni伝票削除Pass OrElse w_FrmPassWard.DialogResult = Windows.Forms.DialogResult.Yes Then        'ＡＳＰ専用
                     genmMode = 処理Mode.削除
                     Call sub処理区分画面設定(genmMode)
-                    mblnFkeyUse(11) = True
+                    mblnFkeyUse(F検索) = True
                     subFkey_Function()
                     Call subSetFocus_KeyControl()
                 End If
                 If w_FrmPassWard IsNot Nothing Then w_FrmPassWard.Dispose()
 
-            Case 11     '検索
+            Case F検索
                 If genmMode = 処理Mode.変更 Or genmMode = 処理Mode.削除 Then
                     If fnc検索_FrmDENP_GET() Then           '引当伝票番号を検索
                         If 0 < fncGet_1伝票() Then           '引当伝票の内容を取得
@@ -400,7 +400,7 @@ Public Class frmMT0901
                 End If
 
 
-            Case 12     '実行
+            Case F実行
                 ' fnc実行処理 sets the flag and this handler clears it after every run, success or
                 ' not. A second F12 that arrives while a confirmation or error box from the first
                 ' run is open is ignored.
@@ -425,7 +425,7 @@ Public Class frmMT0901
                 Call fnc検索ByMasterGet(-14, Nothing)
                 CntFP.cntsubFP_Disp(1)
 
-            Case 17
+            Case F設定
                 w_frmMT0901_設定 = New frmMT0901_設定
                 w_frmMT0901_設定.ShowDialog()
                 If w_frmMT0901_設定.DialogResult = Windows.Forms.DialogResult.Yes Then
@@ -510,27 +510,27 @@ Public Class frmMT0901
     Private Sub sub処理区分Fkey設定(ByVal enmMode As 処理Mode)
         Select Case enmMode
             Case 処理Mode.新規
-                mblnFkeyUse(1) = False
-                mblnFkeyUse(3) = True
-                mblnFkeyUse(6) = False
-                mblnFkeyUse(7) = False
-                mblnFkeyUse(8) = False
-                mblnFkeyUse(9) = False
-                mblnFkeyUse(11) = False
-                mblnFkeyUse(12) = True
+                mblnFkeyUse(F終了) = False
+                mblnFkeyUse(F中止) = True
+                mblnFkeyUse(F新規) = False
+                mblnFkeyUse(F変更) = False
+                mblnFkeyUse(F削除) = False
+                mblnFkeyUse(F印刷) = False
+                mblnFkeyUse(F検索) = False
+                mblnFkeyUse(F実行) = True
                 mblnFkeyUse(F担当) = False
-                mblnFkeyUse(17) = False
+                mblnFkeyUse(F設定) = False
             Case 処理Mode.変更, 処理Mode.削除
-                mblnFkeyUse(1) = False
-                mblnFkeyUse(3) = True
-                mblnFkeyUse(6) = False
-                mblnFkeyUse(7) = False
-                mblnFkeyUse(8) = False
-                mblnFkeyUse(9) = False
-                mblnFkeyUse(11) = False
-                mblnFkeyUse(12) = True
+                mblnFkeyUse(F終了) = False
+                mblnFkeyUse(F中止) = True
+                mblnFkeyUse(F新規) = False
+                mblnFkeyUse(F変更) = False
+                mblnFkeyUse(F削除) = False
+                mblnFkeyUse(F印刷) = False
+                mblnFkeyUse(F検索) = False
+                mblnFkeyUse(F実行) = True
                 mblnFkeyUse(F担当) = False
-                mblnFkeyUse(17) = False
+                mblnFkeyUse(F設定) = False
         End Select
         Call subFkey_Function()
     End Sub
@@ -752,41 +752,41 @@ Public Class frmMT0901
         With CntFP
             .mcntFP_Init()
             .mcntFPintF_FUNC(0) = True
-            .mcntFPintF_FUNC(1) = True
-            .mcntFPstrL_NAME(1) = "F1"
-            .mcntFPstrB_NAME(1) = "終了"
-            .mcntFPcolBColor(1) = Color.LightCoral
-            .mcntFPcolFColor(1) = Color.Black
-            .mcntFPintF_FUNC(3) = False
-            .mcntFPstrL_NAME(3) = "F3"
-            .mcntFPstrB_NAME(3) = "中止"
-            .mcntFPcolBColor(3) = Color.LightPink
-            .mcntFPcolFColor(3) = Color.Red
-            .mcntFPintF_FUNC(5) = False
-            .mcntFPstrL_NAME(5) = "F5"
-            .mcntFPstrB_NAME(5) = "フリー"
-            .mcntFPcolBColor(5) = gcolBフリー
-            .mcntFPcolFColor(5) = gcolFフリー
-            .mcntFPintF_FUNC(6) = False
-            .mcntFPstrL_NAME(6) = "F6"
-            .mcntFPstrB_NAME(6) = "新規"
-            .mcntFPcolBColor(6) = gcolB新規
-            .mcntFPcolFColor(6) = gcolF新規
-            .mcntFPintF_FUNC(7) = False
-            .mcntFPstrL_NAME(7) = "F7"
-            .mcntFPstrB_NAME(7) = "変更"
-            .mcntFPcolBColor(7) = gcolB変更
-            .mcntFPcolFColor(7) = gcolF変更
-            .mcntFPintF_FUNC(8) = False
-            .mcntFPstrL_NAME(8) = "F8"
-            .mcntFPstrB_NAME(8) = "削除"
-            .mcntFPcolBColor(8) = gcolB削除
-            .mcntFPcolFColor(8) = gcolF削除
-            .mcntFPintF_FUNC(9) = False
-            .mcntFPstrL_NAME(9) = "F9"
-            .mcntFPstrB_NAME(9) = "印字"
-            .mcntFPcolBColor(9) = gcolB印字
-            .mcntFPcolFColor(9) = gcolF印字
+            .mcntFPintF_FUNC(F終了) = True
+            .mcntFPstrL_NAME(F終了) = "F1"
+            .mcntFPstrB_NAME(F終了) = "終了"
+            .mcntFPcolBColor(F終了) = Color.LightCoral
+            .mcntFPcolFColor(F終了) = Color.Black
+            .mcntFPintF_FUNC(F中止) = False
+            .mcntFPstrL_NAME(F中止) = "F3"
+            .mcntFPstrB_NAME(F中止) = "中止"
+            .mcntFPcolBColor(F中止) = Color.LightPink
+            .mcntFPcolFColor(F中止) = Color.Red
+            .mcntFPintF_FUNC(Fフリー) = False
+            .mcntFPstrL_NAME(Fフリー) = "F5"
+            .mcntFPstrB_NAME(Fフリー) = "フリー"
+            .mcntFPcolBColor(Fフリー) = gcolBフリー
+            .mcntFPcolFColor(Fフリー) = gcolFフリー
+            .mcntFPintF_FUNC(F新規) = False
+            .mcntFPstrL_NAME(F新規) = "F6"
+            .mcntFPstrB_NAME(F新規) = "新規"
+            .mcntFPcolBColor(F新規) = gcolB新規
+            .mcntFPcolFColor(F新規) = gcolF新規
+            .mcntFPintF_FUNC(F変更) = False
+            .mcntFPstrL_NAME(F変更) = "F7"
+            .mcntFPstrB_NAME(F変更) = "変更"
+            .mcntFPcolBColor(F変更) = gcolB変更
+            .mcntFPcolFColor(F変更) = gcolF変更
+            .mcntFPintF_FUNC(F削除) = False
+            .mcntFPstrL_NAME(F削除) = "F8"
+            .mcntFPstrB_NAME(F削除) = "削除"
+            .mcntFPcolBColor(F削除) = gcolB削除
+            .mcntFPcolFColor(F削除) = gcolF削除
+            .mcntFPintF_FUNC(F印刷) = False
+            .mcntFPstrL_NAME(F印刷) = "F9"
+            .mcntFPstrB_NAME(F印刷) = "印字"
+            .mcntFPcolBColor(F印刷) = gcolB印字
+            .mcntFPcolFColor(F印刷) = gcolF印字
             .mcntFPintF_FUNC(F検索) = False
             .mcntFPstrL_NAME(F検索) = "F11"
             .mcntFPstrB_NAME(F検索) = "検索"
@@ -1725,7 +1725,7 @@ Public Class frmMT0901
             CntFP.mcntFPstrMsg = " F12実行で、この伝票を削除します。"
             CntFP.cntsubFP_Disp(5)
             ' In delete mode focus goes to F12, so one key press deletes the slip.
-            CntFP.cntsubFP_Focus(12)
+            CntFP.cntsubFP_Focus(F実行)
         End If
     End Sub
 #End Region
