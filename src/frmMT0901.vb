@@ -456,11 +456,11 @@ Public Class frmMT0901
         ' encoding.
         w_stmWrite = New System.IO.StreamWriter(strFilePath, False, System.Text.Encoding.Default)
         w_xmlSerializer = New System.Xml.Serialization.XmlSerializer(GetType(XmlData))
-        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(2))
-        mXml画面定義.Xml得意先 = fncMake1Line(gudt項目Data(3))
-        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(4))
-        mXml画面定義.Xml伝票日付 = fncMake1Line(gudt項目Data(5))
-        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(6))
+        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(KeyCtrl.店舗))
+        mXml画面定義.Xml得意先 = fncMake1Line(gudt項目Data(KeyCtrl.得意先))
+        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(KeyCtrl.担当者))
+        mXml画面定義.Xml伝票日付 = fncMake1Line(gudt項目Data(KeyCtrl.伝票日付))
+        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(KeyCtrl.伝票番号))
 
         w_xmlSerializer.Serialize(w_stmWrite, mXml画面定義)
         w_stmWrite.Close()
@@ -737,11 +737,11 @@ Public Class frmMT0901
             .txtTanto.Tag = KeyCtrl.担当者
             .txtSDate.Tag = KeyCtrl.伝票日付
             .txtDenp.Tag = KeyCtrl.伝票番号
-            mctrlKey(2) = .txtTenpo
-            mctrlKey(3) = .txt顧客
-            mctrlKey(4) = .txtTanto
-            mctrlKey(5) = .txtSDate
-            mctrlKey(6) = .txtDenp
+            mctrlKey(KeyCtrl.店舗) = .txtTenpo
+            mctrlKey(KeyCtrl.得意先) = .txt顧客
+            mctrlKey(KeyCtrl.担当者) = .txtTanto
+            mctrlKey(KeyCtrl.伝票日付) = .txtSDate
+            mctrlKey(KeyCtrl.伝票番号) = .txtDenp
         End With
     End Sub
 #End Region
@@ -865,15 +865,15 @@ Public Class frmMT0901
         gudt項目Data(0).strName = mXml画面定義.XmlTitle
         gudt項目Data(1).strName = mXml画面定義.XmlMyPrinter
         Dim strData() As String = Split(mXml画面定義.Xml店舗, ",")
-        sub各項目定義変換処理(strData, 2)
+        sub各項目定義変換処理(strData, KeyCtrl.店舗)
         strData = Split(mXml画面定義.Xml得意先, ",")
-        sub各項目定義変換処理(strData, 3)
+        sub各項目定義変換処理(strData, KeyCtrl.得意先)
         strData = Split(mXml画面定義.Xml担当者, ",")
-        sub各項目定義変換処理(strData, 4)
+        sub各項目定義変換処理(strData, KeyCtrl.担当者)
         strData = Split(mXml画面定義.Xml伝票日付, ",")
-        sub各項目定義変換処理(strData, 5)
+        sub各項目定義変換処理(strData, KeyCtrl.伝票日付)
         strData = Split(mXml画面定義.Xml伝票番号, ",")
-        sub各項目定義変換処理(strData, 6)
+        sub各項目定義変換処理(strData, KeyCtrl.伝票番号)
     End Sub
 
     ''' <summary>
@@ -896,11 +896,11 @@ Public Class frmMT0901
 
     Private Sub sub画面項目セット処理()
         With Me
-            subSet画面項目属性(2, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
-            subSet画面項目属性(3, .lbl顧客CCD, .txt顧客, .lbl顧客NM)
-            subSet画面項目属性(4, .lblTantoCD, .txtTanto, .lblTantoNM)
-            subSet画面項目属性(5, .lblSDate, .txtSDate, Nothing)
-            subSet画面項目属性(6, .lblDenp, .txtDenp, Nothing)
+            subSet画面項目属性(KeyCtrl.店舗, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
+            subSet画面項目属性(KeyCtrl.得意先, .lbl顧客CCD, .txt顧客, .lbl顧客NM)
+            subSet画面項目属性(KeyCtrl.担当者, .lblTantoCD, .txtTanto, .lblTantoNM)
+            subSet画面項目属性(KeyCtrl.伝票日付, .lblSDate, .txtSDate, Nothing)
+            subSet画面項目属性(KeyCtrl.伝票番号, .lblDenp, .txtDenp, Nothing)
         End With
     End Sub
 
@@ -1158,13 +1158,13 @@ Public Class frmMT0901
 #Region "  初期値のキー項目(subInit_KeyControl)"
     Private Sub subInit_KeyControl(ByVal bln初期化 As Boolean)
         Dim intI As Integer
-        For intI = 2 To 6
+        For intI = KeyCtrl.店舗 To KeyCtrl.伝票番号
             ' A field is reset only when its init value is positive or on full initialisation.
             ' Otherwise the previous slip's value is kept for the next one.
             If 0 < gudt項目Data(intI).intInit Or bln初期化 Then 'ＡＳＰ専用
                 mblnChk_Cancel = True
                 Select Case intI
-                    Case 2
+                    Case KeyCtrl.店舗
                         If gintIni処理店舗 <> 99999 Then
                             mctrlKey(intI).Text = gintIni処理店舗.ToString
                             Me.lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
@@ -1172,13 +1172,13 @@ Public Class frmMT0901
                             mctrlKey(intI).Text = ""
                             Me.lblTenpoNM.Text = ""
                         End If
-                    Case 3
+                    Case KeyCtrl.得意先
                         mctrlKey(intI).Text = gudt項目Data(intI).strNewSet
                         Me.lbl顧客NM.Text = ""
-                    Case 4
+                    Case KeyCtrl.担当者
                         mctrlKey(intI).Text = glngIni担当者.ToString
                         Me.lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, glngIni担当者)
-                    Case 5
+                    Case KeyCtrl.伝票日付
                         ' A blank or 0 setting leaves the date empty; any other number fills in
                         ' today's date. Non-numeric text makes CInt throw.
                         If Trim(gudt項目Data(intI).strNewSet) = "" OrElse CInt(gudt項目Data(intI).strNewSet) = 0 Then
@@ -1198,7 +1198,7 @@ Public Class frmMT0901
     Private Sub subSetFocus_KeyControl()
         Dim intI As Integer
         mblnChk_Cancel = True
-        For intI = 2 To 6
+        For intI = KeyCtrl.店舗 To KeyCtrl.伝票番号
             ' The first key field from 2 to 6 with a positive focus setting receives focus. If
             ' none has one, the customer field does.
             If 0 < gudt項目Data(intI).intFocus Then
@@ -1207,7 +1207,7 @@ Public Class frmMT0901
                 Exit Sub
             End If
         Next
-        mctrlKey(3).Focus()
+        mctrlKey(KeyCtrl.得意先).Focus()
         mblnChk_Cancel = False
     End Sub
 #End Region
@@ -1216,18 +1216,18 @@ Public Class frmMT0901
         Dim intI As Integer
         Dim strチェック As String = ""
         Dim lngCreditCD As Long
-        For intI = 2 To 6
+        For intI = KeyCtrl.店舗 To KeyCtrl.伝票番号
             If mctrlKey(intI).Text = "" Then
                 Select Case intI
-                    Case 2
+                    Case KeyCtrl.店舗
                         strチェック = "店舗番号の入力がありません"
-                    Case 3
+                    Case KeyCtrl.得意先
                         strチェック = "得意先番号の入力がありません"
-                    Case 4
+                    Case KeyCtrl.担当者
                         strチェック = "担当者の入力がありません"
-                    Case 5
+                    Case KeyCtrl.伝票日付
                         strチェック = "伝票日付の入力がありません"
-                    Case 6
+                    Case KeyCtrl.伝票番号
                         strチェック = "伝票番号の入力がありません"
                 End Select
                 Exit For
@@ -1245,7 +1245,7 @@ Public Class frmMT0901
         ' non-empty.
         If fncGetNM_MyTable(gdtbTENPO, CInt(Me.txtTenpo.Text)) = "未登録" Then
             strチェック = "店舗番号の登録がありません"
-            intI = 2
+            intI = KeyCtrl.店舗
         End If
 
         'ＤＢチェックあり得意先    'ＡＳＰ専用
@@ -1255,13 +1255,13 @@ Public Class frmMT0901
         If strチェック = "" AndAlso lngCreditCD > 0 Then
             If Not gobjKmf.fncGetByCCD(lngCreditCD) Then
                 strチェック = "得意先コードの登録がありません"
-                intI = 3
+                intI = KeyCtrl.得意先
             End If
         End If
 
         If strチェック = "" AndAlso fncGetNM_MyTable(gdtbTANTO, CInt(Me.txtTanto.Text)) = "未登録" Then
             strチェック = "担当者番号の登録がありません"
-            intI = 4
+            intI = KeyCtrl.担当者
         End If
 
         If strチェック <> "" Then
@@ -1271,7 +1271,7 @@ Public Class frmMT0901
         End If
 
         ' A slip number of 0 is rejected without any message.
-        If CInt(mctrlKey(6).Text.Trim) = 0 Then Return False
+        If CInt(mctrlKey(KeyCtrl.伝票番号).Text.Trim) = 0 Then Return False
         Return True
     End Function
 #End Region
@@ -1847,7 +1847,7 @@ Public Class frmMT0901
             .intKAISYA = gintIni会社
             .intS_DATE = fncCheck_CInt(txtSDate.Text)
             .intTENPO = fncCheck_CInt(txtTenpo.Text)
-            .intREGNO = 999
+            .intREGNO = gintCheckRegi
             .intKUBN = 30
             .lngKYAKU = fncCheck_CLng(lblKmfCD.Text)
             .intDDATE = .intS_DATE
