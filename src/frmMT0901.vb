@@ -1053,11 +1053,10 @@ Public Class frmMT0901
             Else
                 Dim lngCCD As Long = fncCheck_CLng(Me.txt顧客.Text)
                 If 0 < gintKYAKU_Lable_CD Then
-                    Dim ObjJAN As cls共通.mClsＪＡＮ管理 = gobj共通JAN
-                    ObjJAN.mlngInJAN = lngCCD
-                    ObjJAN.mintKYAKU_Label_CD = gintKYAKU_Lable_CD
-                    If ObjJAN.Fnc顧客ラベル処理() Then
-                        lngCCD = ObjJAN.mlngOutJAN
+                    gobj共通JAN.mlngInJAN = lngCCD
+                    gobj共通JAN.mintKYAKU_Label_CD = gintKYAKU_Lable_CD
+                    If gobj共通JAN.Fnc顧客ラベル処理() Then
+                        lngCCD = gobj共通JAN.mlngOutJAN
                         Me.txt顧客.Text = gobj共通JAN.mlngOutJAN.ToString
                     Else
                         Dim strチェック As String = "得意先ｺｰﾄﾞの値が正しくありません。"
@@ -1129,7 +1128,7 @@ Public Class frmMT0901
             mblnERR_On = True
         Else
             '----- 初期値セット -----
-            objNum = CType(txtWork.Text, Object)
+            objNum = txtWork.Text
             strWork = fncGetNM_MyTable(dtb, objNum)
             ' fncGetNM_MyTable returns the text "未登録" for a code not in the table; every check in
             ' this form tests for that text.
@@ -1610,7 +1609,6 @@ Public Class frmMT0901
         Dim strKamoku As String
         Dim intI As Integer = 0
 
-        intRow = 0
         ' One extra row is added for the trailing blank row. Array elements 1..intReadMax fill
         ' grid rows 0..intReadMax-1.
         mrsMEISAI.MaxMRows = intReadMax + 1
@@ -1627,15 +1625,14 @@ Public Class frmMT0901
 
 #Region "  明細の合計計算(subTotal_Mrs)"
     Private Sub subTotal_Mrs()
-        Dim intI, intI2 As Integer
+        Dim intI As Integer
         Dim decT1 As Decimal
         Dim intRow As Integer
         decT1 = 0
         ' Runs over grid rows 0 to MaxMRows - 2, skipping the blank row. With 0 or 1 rows the loop
         ' does not run and both totals show 0.
         For intI = 0 To mrsMEISAI.MaxMRows - 2
-            intI2 = intI + 1
-            intRow = intI2
+            intRow = intI + 1
             '削除行チェック
             If gudtMeisai(intRow).DecDATA12 = 0 Then
                 decT1 = decT1 + gudtMeisai(intRow).DecDATA1                      '入金合計
