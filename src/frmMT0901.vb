@@ -1502,14 +1502,13 @@ Public Class frmMT0901
 #Region "  マルチシートのセル移動のイベント(mrsMEISAI_LeaveCell)"
     Private Sub mrsMEISAI_LeaveCell(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.MLeaveCellEventArgs) Handles _
  mrsMEISAI.LeaveCell
-        Dim bln矢印key As Boolean = False
+        Dim blnEnterKey As Boolean = False
 
-        ' bln矢印key is True only for moves made with Enter; every other move passes False.
         If e.MoveStatus = GrapeCity.Win.ElTabelle.MoveStatus.EnterKeyMove Then
-            bln矢印key = True
+            blnEnterKey = True
         End If
 
-        If fncCheckSet_MrsValue(sender, bln矢印key) Then
+        If fncCheckSet_MrsValue(sender, blnEnterKey) Then
         Else
             e.Cancel = True
         End If
@@ -1517,11 +1516,11 @@ Public Class frmMT0901
 
 
     Private Sub mrsMEISAI_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles mrsMEISAI.Validated
-        Dim bln矢印key As Boolean = False
+        Dim blnEnterKey As Boolean = False
         ' ActiveMRowIndex is negative when no row is active; checking anyway would write into the
         ' wrong element.
         If 0 <= mrsMEISAI.ActiveMRowIndex Then      '再ON時の行０誤設定防止
-            If fncCheckSet_MrsValue(sender, bln矢印key) Then
+            If fncCheckSet_MrsValue(sender, blnEnterKey) Then
             Else
                 mrsMEISAI.Focus()
             End If
@@ -1530,7 +1529,7 @@ Public Class frmMT0901
 #End Region
 
 #Region "  マルチシートのセルデータチェック(fncCheckSet_MrsValue)"
-    Private Function fncCheckSet_MrsValue(ByVal sender As Object, ByVal bln矢印key As Boolean) As Boolean                 'ＡＳＰ専用
+    Private Function fncCheckSet_MrsValue(ByVal sender As Object, ByVal blnEnterKey As Boolean) As Boolean                 'ＡＳＰ専用
         Dim intRow As Integer = mrsMEISAI.ActiveMRowIndex
         Dim str科目NM As String
         Dim int科目CD As Integer
@@ -1562,7 +1561,7 @@ Public Class frmMT0901
                 If "未登録" = str科目NM Then
                     Me.mrsMEISAI.Item(intRow, "KAMOKU_NM").Value = str科目NM
                     If intRow + 1 = mrsMEISAI.MaxMRows Then
-                        If bln矢印key Then
+                        If blnEnterKey Then
                             Return True
                         End If
                     End If
