@@ -1,4 +1,4 @@
-''' <summary>Issue 4: change and delete a payment slip (F7, F8), found by its key or by F11.</summary>
+''' <summary>Change and delete a payment slip (F7, F8), found by its key or by F11.</summary>
 Public Class ChangeDeleteTests
     ''' <summary>A payment slip of 2026/12/01 written as the program writes it, lines (account, amount).</summary>
     Private Sub subSlip(ByVal intTenpo As Integer, ByVal lngCCD As Long, ByVal intDenp As Integer, ByVal ParamArray intLines() As Integer)

@@ -1,4 +1,4 @@
-''' <summary>Issue 6 (and the exit of issue 2): the clerk change, F1 writing it back, and the settings screen.</summary>
+''' <summary>The clerk change, F1 writing it back, and the settings screen.</summary>
 Public Class ClerkSettingsTests
     Private Sub subPickClerk(ByVal strCD As String, ByVal strPass As String)
         UI.PickInSearch(strCD)

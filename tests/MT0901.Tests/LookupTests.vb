@@ -1,4 +1,4 @@
-''' <summary>Issue 5: the lookups on the key fields.</summary>
+''' <summary>The lookups on the key fields.</summary>
 Public Class LookupTests
     <Fact>
     Sub MasterSearchFillsStoreCustomerAndClerkAndEscLeavesTheField()

@@ -1,4 +1,4 @@
-''' <summary>Issue 3: a new payment slip, from its keys to F12.</summary>
+''' <summary>A new payment slip, from its keys to F12.</summary>
 Public Class NewSlipTests
     <Fact>
     Sub NewSlipIsSavedWithItsUntickedLinesAndTheSameKeyIsThenRefused()

@@ -1,4 +1,4 @@
-''' <summary>Issue 2: start-up, exit, cancel, and the rules of the function-key panel and the input box.</summary>
+''' <summary>Start-up, exit, cancel, and the rules of the function-key panel and the input box.</summary>
 Public Class StartupTests
     <Fact>
     Sub StartShowsHeaderMastersAndAccounts()
